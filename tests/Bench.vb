@@ -1,0 +1,45 @@
+Imports System.IO
+Imports Autodesk.Revit.UI
+Imports Xunit
+
+''' <summary>What each test starts from: no licence, no answers left, and stand-in documents of its own.</summary>
+Public MustInherit Class Bench
+    Protected ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+
+    Protected Sub New()
+        Licensing.ActiveLic = False
+        TaskDialog.Answers.Clear()
+        TaskDialog.Shown.Clear()
+        File.Delete(LicenceFile)
+    End Sub
+
+    Protected Shared ReadOnly Property LicenceFile As String
+        Get
+            Return Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "\ZALMETIX\WaterMark.lic"
+        End Get
+    End Property
+
+    ''' <summary>A copy of the sample document, or a document of the given lines.</summary>
+    Protected Function Document(name As String, ParamArray lines As String()) As String
+        Dim target As String = Path.Combine(Folder, name)
+        If lines.Length = 0 Then
+            File.Copy(Path.Combine(Path.GetDirectoryName(GetType(Bench).Assembly.Location), "..", "stubs", "RevitHost", "Sample.rvt"), target)
+        Else
+            File.WriteAllLines(target, lines)
+        End If
+        Return target
+    End Function
+
+    ''' <summary>Runs a command of the add-in as Revit does, the answers given in turn to the windows it opens.</summary>
+    Protected Function Run(person As Person, command As String, doc As String, ParamArray selection As Integer()) As Result
+        Using person
+            Return RevitHost.Host.Run("RevitWaterMark." & command, doc, selection)
+        End Using
+    End Function
+
+    ''' <summary>The WaterMark of each element of a saved document, Nothing where it holds none.</summary>
+    Protected Shared Function Marks(doc As String) As Dictionary(Of Integer, String)
+        Dim d = New Autodesk.Revit.ApplicationServices.Application().OpenDocumentFile(doc)
+        Return New Autodesk.Revit.DB.FilteredElementCollector(d).ToDictionary(Function(el) el.Id.IntegerValue, Function(el) WaterMarkStorage.Read(el))
+    End Function
+End Class
