@@ -22,7 +22,10 @@ Public Class Person
     End Sub
 
     Private Sub Look(sender As Object, e As EventArgs)
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+        ' A dialog shown again is often the same form: it counts anew once it has been hidden.
+        seen.RemoveWhere(Function(f) Not f.Visible)
+        ' The newest window is the one on top.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
             If Date.Now > deadline Then f.Close()
             If Not f.Visible OrElse seen.Contains(f) Then Continue For
             seen.Add(f)
