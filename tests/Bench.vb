@@ -11,6 +11,7 @@ Public MustInherit Class Bench
         TaskDialog.Answers.Clear()
         TaskDialog.Shown.Clear()
         File.Delete(LicenceFile)
+        Global.RevitWaterMark.My.MySettings.Default.Reset()
     End Sub
 
     Protected Shared ReadOnly Property LicenceFile As String
@@ -33,8 +34,23 @@ Public MustInherit Class Bench
     ''' <summary>Runs a command of the add-in as Revit does, the answers given in turn to the windows it opens.</summary>
     Protected Function Run(person As Person, command As String, doc As String, ParamArray selection As Integer()) As Result
         Using person
-            Return RevitHost.Host.Run("RevitWaterMark." & command, doc, selection)
+            Run = RevitHost.Host.Run("RevitWaterMark." & command, doc, selection)
         End Using
+        Assert.False(person.TimedOut)
+        Assert.Empty(person.Steps)
+    End Function
+
+    ''' <summary>Assigns a WaterMark of the company, its website and the password, behind an active licence, at the level answered.</summary>
+    Protected Function Assign(doc As String, company As String, password As String, level As TaskDialogResult, ParamArray selection As Integer()) As Result
+        Licensing.ActiveLic = True
+        TaskDialog.Answers.Enqueue(level)
+        Return Run(New Person(Sub(f)
+                                  Dim form As frmAssign = CType(f, frmAssign)
+                                  form.txtCo.Text = company
+                                  form.txtWeb.Text = company.ToLower() & ".example"
+                                  form.txtPassword.Text = password
+                                  form.Button1.PerformClick()
+                              End Sub), "WMAssignCommand", doc, selection)
     End Function
 
     ''' <summary>The WaterMark of each element of a saved document, Nothing where it holds none.</summary>

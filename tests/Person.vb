@@ -11,7 +11,8 @@ Public Class Person
     Public ReadOnly Steps As New Queue(Of Action(Of Form))
     Private ReadOnly seen As New HashSet(Of Form)
     Private ReadOnly timer As New Timer With {.Interval = 50}
-    Private ReadOnly deadline As Date = Date.Now.AddSeconds(60)
+    Private ReadOnly deadline As Date = Date.Now.AddSeconds(20)
+    Public TimedOut As Boolean
 
     Public Sub New(ParamArray answers As Action(Of Form)())
         For Each a In answers
@@ -26,7 +27,10 @@ Public Class Person
         seen.RemoveWhere(Function(f) Not f.Visible)
         ' The newest window is the one on top.
         For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse().ToArray()
-            If Date.Now > deadline Then f.Close()
+            If Date.Now > deadline Then
+                TimedOut = True
+                f.Close()
+            End If
             If Not f.Visible OrElse seen.Contains(f) Then Continue For
             seen.Add(f)
             Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
