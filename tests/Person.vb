@@ -10,6 +10,7 @@ Public Class Person
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Steps As New Queue(Of Action(Of Form))
     Private ReadOnly seen As New HashSet(Of Form)
+    Private ReadOnly busy As New HashSet(Of Form)
     Private ReadOnly timer As New Timer With {.Interval = 50}
     Private ReadOnly deadline As Date = Date.Now.AddSeconds(20)
     Public TimedOut As Boolean
@@ -31,7 +32,8 @@ Public Class Person
                 TimedOut = True
                 f.Close()
             End If
-            If Not f.Visible OrElse seen.Contains(f) Then Continue For
+            ' A window shown again while its own answer runs (hidden behind a dialog) needs none.
+            If Not f.Visible OrElse seen.Contains(f) OrElse busy.Contains(f) Then Continue For
             seen.Add(f)
             Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If text IsNot Nothing Then
@@ -39,7 +41,14 @@ Public Class Person
                 f.BeginInvoke(New Action(AddressOf f.Close))
             ElseIf Steps.Count > 0 Then
                 Dim answer As Action(Of Form) = Steps.Dequeue()
-                f.BeginInvoke(Sub() answer(f))
+                busy.Add(f)
+                f.BeginInvoke(Sub()
+                                  Try
+                                      answer(f)
+                                  Finally
+                                      busy.Remove(f)
+                                  End Try
+                              End Sub)
             End If
         Next
     End Sub
