@@ -34,7 +34,9 @@ Public Class LicensingTests
                                  Person.Choose(fromButton))
         Run(person, "WMInfoCommand", Document("a.rvt"))
 
-        Assert.Equal({"/select," & fromDialog, "/select," & fromButton}, File.ReadAllLines(Path.Combine(Folder, "selected")))
+        Dim selected As String = Path.Combine(Folder, "selected")
+        Threading.SpinWait.SpinUntil(Function() File.Exists(selected) AndAlso File.ReadAllLines(selected).Length = 2, 5000)
+        Assert.Equal({"/select," & fromDialog, "/select," & fromButton}, File.ReadAllLines(selected))
         Assert.Equal(2, person.Messages.Where(Function(m) m = "Email license request file to licensing@vendor.example").Count())
         For Each request As String In {fromDialog, fromButton}
             Assert.Equal({"WaterMark.licreq"}, Directory.GetFiles(Path.GetDirectoryName(request)).Select(Function(f) Path.GetFileName(f)))
