@@ -11,6 +11,8 @@ Public Class FormsTests
         SharedParams.lstErrors.Add("101 Wall 1")
         TaskDialog.Answers.Enqueue(TaskDialogResult.Close)
         Dim forms As Form() = {New frmAssign(New globalvars, False), New frmAudit, New frmBatch, New frmCharts, New frmErrors, New frmHelp, New frmInfo, New frmScan}
+        ' As the audit command does: the grid outside the form fails to paint on Mono.
+        CType(forms(1), frmAudit).DataGridView1.Visible = False
         For Each f As Form In forms
             f.Show()
             Application.DoEvents()

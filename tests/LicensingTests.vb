@@ -51,7 +51,7 @@ Public Class LicensingTests
         Next
     End Sub
 
-    ''' <summary>Undoes the request's pixel swaps: the same seeded pairs, taken back in reverse.</summary>
+    ''' <summary>Undoes the request's pixel swaps, pixels counted in row order: the same seeded pairs, taken back in reverse.</summary>
     Private Shared Sub Unscramble(bmp As Bitmap)
         Dim n As Integer = bmp.Width * bmp.Height - 1
         Dim used(n) As Boolean
@@ -71,7 +71,9 @@ Public Class LicensingTests
             Loop While a < n AndAlso used(a)
         End While
         For Each pair As Integer() In pairs
-            Encryption.swap(bmp, pair(0), pair(1))
+            Dim w As Integer = bmp.Width, pixel As Color = bmp.GetPixel(pair(0) Mod w, pair(0) \ w)
+            bmp.SetPixel(pair(0) Mod w, pair(0) \ w, bmp.GetPixel(pair(1) Mod w, pair(1) \ w))
+            bmp.SetPixel(pair(1) Mod w, pair(1) \ w, pixel)
         Next
     End Sub
 
