@@ -101,6 +101,6 @@ Public Class AssignTests
         TaskDialog.Answers.Enqueue(TaskDialogResult.Close)
         Assert.Equal(Result.Cancelled, Run(New Person(), "WMAssignCommand", doc))
         Assert.StartsWith("Your current license: No Active License", TaskDialog.Shown.Single())
-        Assert.Equal(File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(Bench).Assembly.Location), "..", "stubs", "RevitHost", "Sample.rvt")), File.ReadAllText(doc))
+        Assert.Equal(File.ReadAllText(Sample), File.ReadAllText(doc))
     End Sub
 End Class

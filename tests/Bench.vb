@@ -20,11 +20,13 @@ Public MustInherit Class Bench
         End Get
     End Property
 
+    Protected Shared ReadOnly Sample As String = Path.Combine(Path.GetDirectoryName(GetType(Bench).Assembly.Location), "..", "stubs", "RevitHost", "Sample.rvt")
+
     ''' <summary>A copy of the sample document, or a document of the given lines.</summary>
     Protected Function Document(name As String, ParamArray lines As String()) As String
         Dim target As String = Path.Combine(Folder, name)
         If lines.Length = 0 Then
-            File.Copy(Path.Combine(Path.GetDirectoryName(GetType(Bench).Assembly.Location), "..", "stubs", "RevitHost", "Sample.rvt"), target)
+            File.Copy(Sample, target)
         Else
             File.WriteAllLines(target, lines)
         End If

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
@@ -63,7 +62,7 @@ Public Class Person
                End Sub
     End Function
 
-    Public Shared Sub Click(f As Form, ParamArray texts As String())
+    Private Shared Sub Click(f As Form, ParamArray texts As String())
         f.Controls.OfType(Of Button)().First(Function(b) texts.Contains(b.Text)).PerformClick()
     End Sub
 
