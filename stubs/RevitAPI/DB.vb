@@ -51,7 +51,15 @@ Namespace Autodesk.Revit.DB
         Friend ReadOnly Elements As New List(Of Element)
         Friend OpenTransactions As Integer
         Public ReadOnly Property PathName As String
+        Private modified As Boolean
         Public Property IsModified As Boolean
+            Get
+                Return modified
+            End Get
+            Friend Set(value As Boolean)
+                modified = value
+            End Set
+        End Property
         Friend Sub New(path As String)
             PathName = IO.Path.GetFullPath(path)
             For Each line As String In File.ReadAllLines(PathName)
