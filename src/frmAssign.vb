@@ -110,12 +110,20 @@ Public Class frmAssign
         OFile.RestoreDirectory = True
 
         If OFile.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ' Image.FromFile keeps the file locked until the image is disposed.
-            PictureBox1.Image = Image.FromFile(OFile.FileName)
+            ' Image.FromFile keeps the file locked until the image is disposed. A file that is not
+            ' an image keeps the current logo.
+            Try
+                PictureBox1.Image = Image.FromFile(OFile.FileName)
+            Catch ex As Exception
+                MsgBox("The chosen file is not an image.", MsgBoxStyle.Critical, "ZALMETIX WaterMark")
+                Exit Sub
+            End Try
             ' Either side over 100 rejects the image, so 120x80 fails; the default logo returns
             ' and ImagePath is not saved.
             If PictureBox1.Image.Size.Height > 100 Or PictureBox1.Image.Size.Width > 100 Then
+                Dim tooLarge As Image = PictureBox1.Image
                 PictureBox1.Image = My.Resources.Rubix2
+                tooLarge.Dispose()
                 MsgBox("Image must be smaller than, or equal to 100x100 pixels", MsgBoxStyle.Critical, "ZALMETIX WaterMark")
                 Exit Sub
             End If
@@ -190,12 +198,16 @@ Public Class frmAssign
         SharedParams.BatchAssign = True
         SharedParams.lstFiles = New List(Of String)
 
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+            SharedParams.goBool = False
+            Me.Close()
+            Exit Sub
+        End If
         SharedParams.BatchFolder = FolderBrowserDialog1.SelectedPath
 
         For Each dFolder As String In Directory.GetFiles(FolderBrowserDialog1.SelectedPath, "*.*", SearchOption.AllDirectories)
-            ' Matches ".rvt" or ".rfa" anywhere in the path, so "a.rvt.bak" is included.
-            If dFolder.Contains(".rvt") Or dFolder.Contains(".rfa") Then
+            ' Matches the extension .rvt or .rfa in any case, so "a.rvt.bak" is left out.
+            If Path.GetExtension(dFolder).ToLower() = ".rvt" Or Path.GetExtension(dFolder).ToLower() = ".rfa" Then
                 SharedParams.lstFiles.Add(dFolder)
             End If
         Next

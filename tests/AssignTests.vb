@@ -61,6 +61,10 @@ Public Class AssignTests
         Assert.Equal({"Batch", "Batch", "Batch"}, docs.Select(Function(d) Companies(d).Values.First()))
         Assert.Equal("notes", File.ReadAllText(Path.Combine(batch, "notes.txt")))
         Assert.All(Marks(active).Values, Sub(m) Assert.Null(m))
+
+        TaskDialog.Answers.Enqueue(DocumentLevel)
+        Assert.Equal(Result.Cancelled, Run(New Person(Sub(f) CType(f, frmAssign).Button2.PerformClick(), Sub(f) f.Close()), "WMAssignCommand", active))
+        Assert.All(Marks(active).Values, Sub(m) Assert.Null(m))
     End Sub
 
     <Fact>
@@ -68,6 +72,7 @@ Public Class AssignTests
         Dim small As String = Path.Combine(Folder, "small.png"), big As String = Path.Combine(Folder, "big.png")
         Call New Bitmap(40, 30).Save(small)
         Call New Bitmap(120, 80).Save(big)
+        Dim text As String = Document("notes.txt", "not an image")
         Dim pickLogo As MethodInfo = GetType(frmAssign).GetMethod("PictureBox1_Click", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim logos As New List(Of Size)
         Dim person As New Person(Sub(f)
@@ -76,15 +81,17 @@ Public Class AssignTests
                                      logos.Add(form.PictureBox1.Image.Size)
                                      pickLogo.Invoke(f, {Nothing, EventArgs.Empty})
                                      logos.Add(form.PictureBox1.Image.Size)
+                                     pickLogo.Invoke(f, {Nothing, EventArgs.Empty})
+                                     logos.Add(form.PictureBox1.Image.Size)
                                      form.txtCo.Text = "Acme"
                                      form.txtWeb.Text = "acme.example"
                                      form.Button1.PerformClick()
-                                 End Sub, Person.Choose(small), Person.Choose(big))
+                                 End Sub, Person.Choose(small), Person.Choose(text), Person.Choose(big))
         Licensing.ActiveLic = True
         TaskDialog.Answers.Enqueue(DocumentLevel)
         Run(person, "WMAssignCommand", Document("a.rvt"))
-        Assert.Equal({New Size(40, 30), New Size(100, 100)}, logos)
-        Assert.Equal({"Image must be smaller than, or equal to 100x100 pixels"}, person.Messages)
+        Assert.Equal({New Size(40, 30), New Size(40, 30), New Size(100, 100)}, logos)
+        Assert.Equal({"The chosen file is not an image.", "Image must be smaller than, or equal to 100x100 pixels"}, person.Messages)
 
         Dim reopened As Object() = Nothing
         Run(New Person(Sub(f)
