@@ -68,11 +68,11 @@ Public Class frmAudit
                 PictureBox1.Image = Base64ToImage(arrParts(5))
 
                 ' Marks under a .rvt node carry their own element id. Other children take their id
-                ' from the parent node's Tag.
+                ' from the first field of the parent node's Tag.
                 If e.Node.Parent.Text.ToLower.Contains(".rvt") Then
                     strID = arrParts(0)
                 Else
-                    strID = e.Node.Parent.Tag
+                    strID = e.Node.Parent.Tag.Split("|")(0)
                 End If
             Else
                 ' Top-level nodes clear the details. Only a .rfa node keeps an id, taken from the
@@ -91,8 +91,10 @@ Public Class frmAudit
 
             End If
         Catch ex As Exception
-            ' A malformed Tag or image text ends up here, and only the company label is reset.
+            ' A malformed Tag or image text ends up here: the company label is reset and no element
+            ' is left to show.
             lblCo.Text = "..."
+            strID = ""
         End Try
     End Sub
 
