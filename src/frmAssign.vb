@@ -207,7 +207,7 @@ Public Class frmAssign
 
         For Each dFolder As String In Directory.GetFiles(FolderBrowserDialog1.SelectedPath, "*.*", SearchOption.AllDirectories)
             ' Matches the extension .rvt or .rfa in any case, so "a.rvt.bak" is left out.
-            If Path.GetExtension(dFolder).ToLower() = ".rvt" Or Path.GetExtension(dFolder).ToLower() = ".rfa" Then
+            If {".rvt", ".rfa"}.Contains(Path.GetExtension(dFolder).ToLower()) Then
                 SharedParams.lstFiles.Add(dFolder)
             End If
         Next
