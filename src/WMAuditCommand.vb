@@ -10,11 +10,11 @@ Imports Autodesk.Revit.UI
 Public Class WMAuditCommand
     Implements IExternalCommand
 
-    Public Shared gvlf As globalvars
+    Public Shared commandGlobals As globalvars
 
     Public Function Execute(commandData As ExternalCommandData, ByRef message As String, elements As ElementSet) As Result Implements IExternalCommand.Execute
-        gvlf = New globalvars With {.globalapp = commandData.Application}
-        Dim doc As Document = gvlf.globalapp.ActiveUIDocument.Document
+        commandGlobals = New globalvars With {.globalapp = commandData.Application}
+        Dim doc As Document = commandGlobals.globalapp.ActiveUIDocument.Document
         Using scan As New frmScan
             scan.ShowDialog()
         End Using

@@ -2,7 +2,7 @@ Imports System.IO
 Imports Autodesk.Revit.UI
 
 Public Class frmAssign
-    Public Shared ccmmdd As globalvars
+    Public Shared commandGlobals As globalvars
     Public Shared Rvtapp As UIApplication
     Protected m_commanddata As ExternalCommandData
     Public Shared RvtSelection As Autodesk.Revit.DB.ElementSet
@@ -13,7 +13,7 @@ Public Class frmAssign
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
         Rvtapp = cmd.globalapp
-        ccmmdd = cmd
+        commandGlobals = cmd
         ActiveSelection = sel
     End Sub
 

@@ -6,7 +6,7 @@ Public Class frmAudit
     Public Shared Rvtapp As UIApplication
     Private Sub frmAudit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' This is shared and set on Load, so GoToElement needs this form loaded first.
-        Rvtapp = WMAuditCommand.gvlf.globalapp
+        Rvtapp = WMAuditCommand.commandGlobals.globalapp
     End Sub
 
     Public Function Base64ToImage(ByVal base64String As String) As Image

@@ -7,7 +7,7 @@ Public Class FormsTests
 
     <Fact>
     Public Sub EveryFormOpensWithItsIcon()
-        WMAuditCommand.gvlf = New globalvars
+        WMAuditCommand.commandGlobals = New globalvars
         SharedParams.lstErrors.Add("101 Wall 1")
         TaskDialog.Answers.Enqueue(TaskDialogResult.Close)
         Dim forms As Form() = {New frmAssign(New globalvars, False), New frmAudit, New frmBatch, New frmCharts, New frmErrors, New frmHelp, New frmInfo, New frmScan}
