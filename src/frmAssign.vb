@@ -25,7 +25,6 @@ Public Class frmAssign
         If SharedParams.selected = True Then
             SharedParams.Minimal = False
         Else
-            Dim uiDoc As UIDocument = Rvtapp.ActiveUIDocument
             Dim commandDialog = New TaskDialog("ZALMETIX WaterMark") With {
             .MainInstruction = "Assignment Level",
             .MainContent = "Assign WaterMarks to Document-level or Element-Level?" & Microsoft.VisualBasic.vbCrLf & "The first option will assign a single WaterMark to a document, and adds very little additional data overall." & Microsoft.VisualBasic.vbCrLf & "The second option consumes more space, and attaches a WaterMark to all visible elements within documents."
@@ -73,8 +72,7 @@ Public Class frmAssign
             Dim imageBytes As Byte() = ms.ToArray()
 
             ' Convert byte[] to Base64 String
-            Dim base64String As String = Convert.ToBase64String(imageBytes)
-            Return base64String
+            Return Convert.ToBase64String(imageBytes)
         End Using
     End Function
 
@@ -87,8 +85,7 @@ Public Class frmAssign
         ms.Write(imageBytes, 0, imageBytes.Length)
         ' The stream is not disposed because Image.FromStream needs it open for the image's
         ' lifetime.
-        Dim image As Image = System.Drawing.Image.FromStream(ms, True)
-        Return image
+        Return Image.FromStream(ms, True)
     End Function
     Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
         ' The license is checked again before the logo can be changed.
@@ -157,13 +154,12 @@ Public Class frmAssign
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Me.Hide()
 
-        ' bolFalse stays True when SharedParams.selected is set or no level is picked, and then
-        ' the batch ends without listing files.
-        Dim bolFalse As Boolean = True
+        ' noLevelChosen stays True when SharedParams.selected is set or no level is picked, and
+        ' then the batch ends without listing files.
+        Dim noLevelChosen As Boolean = True
         If SharedParams.selected = True Then
             SharedParams.Minimal = False
         Else
-            Dim uiDoc As UIDocument = Rvtapp.ActiveUIDocument
             Dim commandDialog = New TaskDialog("ZALMETIX WaterMark") With {
             .MainInstruction = "Assignment Level",
             .MainContent = "Assign WaterMarks to Document-level or Element-Level?" & Microsoft.VisualBasic.vbCrLf & "The first option will assign a single WaterMark to a document, and adds very little additional data overall." & Microsoft.VisualBasic.vbCrLf & "The second option consumes more space, and attaches a WaterMark to all visible elements within documents."
@@ -171,19 +167,19 @@ Public Class frmAssign
             commandDialog.AddCommandLink(TaskDialogCommandLinkId.CommandLink1, "Document-Level")
             commandDialog.AddCommandLink(TaskDialogCommandLinkId.CommandLink2, "Element-Level (Deep)")
             commandDialog.FooterText = "http://zalmetix.nz"
-            Dim Fresult As TaskDialogResult = commandDialog.Show()
-            If TaskDialogResult.CommandLink1 = Fresult Then
+            Dim result As TaskDialogResult = commandDialog.Show()
+            If TaskDialogResult.CommandLink1 = result Then
                 SharedParams.Minimal = True
-                bolFalse = False
+                noLevelChosen = False
             End If
-            If TaskDialogResult.CommandLink2 = Fresult Then
+            If TaskDialogResult.CommandLink2 = result Then
                 SharedParams.Minimal = False
-                bolFalse = False
+                noLevelChosen = False
             End If
         End If
 
 
-        If bolFalse = True Then
+        If noLevelChosen = True Then
             Me.Close()
             Exit Sub
         End If
@@ -205,10 +201,10 @@ Public Class frmAssign
         End If
         SharedParams.BatchFolder = FolderBrowserDialog1.SelectedPath
 
-        For Each dFolder As String In Directory.GetFiles(FolderBrowserDialog1.SelectedPath, "*.*", SearchOption.AllDirectories)
+        For Each filePath As String In Directory.GetFiles(FolderBrowserDialog1.SelectedPath, "*.*", SearchOption.AllDirectories)
             ' Matches the extension .rvt or .rfa in any case, so "a.rvt.bak" is left out.
-            If {".rvt", ".rfa"}.Contains(Path.GetExtension(dFolder).ToLower()) Then
-                SharedParams.lstFiles.Add(dFolder)
+            If {".rvt", ".rfa"}.Contains(Path.GetExtension(filePath).ToLower()) Then
+                SharedParams.lstFiles.Add(filePath)
             End If
         Next
         Me.Close()

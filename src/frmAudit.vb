@@ -19,7 +19,7 @@ Public Class frmAudit
 
     Public Shared Sub GoToElement(ByVal id As Integer)
         Dim uidoc As UIDocument = Rvtapp.ActiveUIDocument
-        Dim eid As ElementId = New ElementId(Convert.ToInt32(id))
+        Dim eid As ElementId = New ElementId(id)
 
         Dim eidsel As List(Of ElementId) = New List(Of ElementId)
         eidsel.Add(eid)
@@ -64,7 +64,6 @@ Public Class frmAudit
                 lblDate.Text = arrParts(4)
                 LinkLabel1.Text = arrParts(3)
 
-                Dim dimgCol As New DataGridViewImageColumn()
                 PictureBox1.Image = Base64ToImage(arrParts(5))
 
                 ' Marks under a .rvt node carry their own element id. Other children take their id
