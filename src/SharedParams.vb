@@ -28,7 +28,7 @@ Public Class SharedParams
     ''' <summary>
     ''' The password as it is stored in a WaterMark: its SHA-256 in hex, which holds no "|".
     ''' </summary>
-    Public Shared Function WCr(password As String) As String
+    Public Shared Function PasswordHash(password As String) As String
         Using sha As SHA256 = SHA256.Create()
             Return BitConverter.ToString(sha.ComputeHash(Encoding.UTF8.GetBytes(password))).Replace("-", "")
         End Using

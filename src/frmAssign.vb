@@ -49,11 +49,11 @@ Public Class frmAssign
         If ActiveSelection = True Then
             SharedParams.goBool = True
         End If
-        ' Five fields joined by "|": company, website, current time, logo as Base64 JPEG, and WCr
-        ' of the password. Date.Now is formatted in the current culture, and a "|" typed into
-        ' company or website adds extra fields.
-        SharedParams.SignaturePut = txtCo.Text & "|" & txtWeb.Text & "|" & Date.Now & "|" & ImageToBase64(PictureBox1.Image, System.Drawing.Imaging.ImageFormat.Jpeg) & "|" & SharedParams.WCr(txtPassword.Text)
-        SharedParams.PassW = SharedParams.WCr(txtPassword.Text)
+        ' Five fields joined by "|": company, website, current time, logo as Base64 JPEG, and the
+        ' PasswordHash of the password. Date.Now is formatted in the current culture, and a "|"
+        ' typed into company or website adds extra fields.
+        SharedParams.SignaturePut = txtCo.Text & "|" & txtWeb.Text & "|" & Date.Now & "|" & ImageToBase64(PictureBox1.Image, System.Drawing.Imaging.ImageFormat.Jpeg) & "|" & SharedParams.PasswordHash(txtPassword.Text)
+        SharedParams.PassW = SharedParams.PasswordHash(txtPassword.Text)
 
         My.Settings.RegName = txtCo.Text
         My.Settings.URL = txtWeb.Text
@@ -183,8 +183,8 @@ Public Class frmAssign
             Me.Close()
             Exit Sub
         End If
-        SharedParams.SignaturePut = txtCo.Text & "|" & txtWeb.Text & "|" & Date.Now & "|" & ImageToBase64(PictureBox1.Image, System.Drawing.Imaging.ImageFormat.Jpeg) & "|" & SharedParams.WCr(txtPassword.Text)
-        SharedParams.PassW = SharedParams.WCr(txtPassword.Text)
+        SharedParams.SignaturePut = txtCo.Text & "|" & txtWeb.Text & "|" & Date.Now & "|" & ImageToBase64(PictureBox1.Image, System.Drawing.Imaging.ImageFormat.Jpeg) & "|" & SharedParams.PasswordHash(txtPassword.Text)
+        SharedParams.PassW = SharedParams.PasswordHash(txtPassword.Text)
 
         My.Settings.RegName = txtCo.Text
         My.Settings.URL = txtWeb.Text

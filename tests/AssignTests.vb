@@ -22,7 +22,7 @@ Public Class AssignTests
         Assert.InRange(Date.Parse(fields(2)), Date.Now.AddMinutes(-1), Date.Now)
         Assert.Equal(New Size(100, 100), Image.FromStream(New MemoryStream(Convert.FromBase64String(fields(3)))).Size)
         Assert.Equal(5, fields.Length)
-        Assert.Equal(SharedParams.WCr("pw"), fields(4))
+        Assert.Equal(SharedParams.PasswordHash("pw"), fields(4))
         Assert.Single(Marks(doc).Values.Where(Function(m) m IsNot Nothing))
     End Sub
 
